@@ -235,7 +235,7 @@ Module cerun501
         ' The directory of the executing assembly always gets a trailing backslash, so callers can
         ' append file names directly. Example: "\Programme\Headup" becomes "\Programme\Headup\".
         ' The result is also stored in Pfad.
-        Dim CodeExePath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        Dim CodeExePath As String = System.IO.Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath)
         Dim absoluteExePath As String
         If (Mid(CodeExePath, Len(CodeExePath)) <> "\") Then
             absoluteExePath = CodeExePath & "\"
