@@ -73,6 +73,9 @@ Module Grafik
 
         ' &HCC0020 is SRCCOPY, a plain copy of the source pixels.
         cerun501.BitBlt(destHDC, 0, 0, bounds.Width, bounds.Height, hdc, 0, -48, &HCC0020)
+        ' Releasing the device contexts completes the copy into the bitmap.
+        destGraphics.ReleaseHdc(destHDC)
+        g.ReleaseHdc(hdc)
         picturebox.Image = bitmap
     End Sub
 

@@ -20,4 +20,15 @@ Public Class GrafikTests
         Next
         Assert.True(found > 0)
     End Sub
+
+    <Fact>
+    Public Sub SnapshotGivesAScreenSizedBitmap()
+        Dim f As New Form
+        Dim box As New PictureBox
+        f.Controls.Add(box)
+        f.Show()
+        Snapshot("snap", box)
+        Assert.Equal(Screen.PrimaryScreen.Bounds.Size, box.Image.Size)
+        f.Close()
+    End Sub
 End Class
