@@ -1,5 +1,5 @@
 ''' <summary>
-''' What the tests do as a user or a device would: close dialogs, move the pointer.
+''' What the tests do as a user or a device would: close dialogs, move the pointer, run the receiver.
 ''' </summary>
 Module Helpers
     ''' <summary>
@@ -28,5 +28,26 @@ Module Helpers
     ''' </summary>
     Sub Pointer(ByVal c As Control, ByVal name As String, ByVal x As Integer, ByVal y As Integer)
         GetType(Control).GetMethod("On" & name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    ''' <summary>
+    ''' Starts stubs/gps-receiver on these sentences and opens gps1 on its port with gpsstart.
+    ''' </summary>
+    Function StartReceiver(ByVal sentences As String) As Process
+        Dim file = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, sentences.Replace(vbLf, vbCrLf))
+        Dim port = file & ".pty"
+        Dim script = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/gps-receiver")
+        Dim p = Process.Start(New ProcessStartInfo(script, port & " " & file) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Do Until IO.File.Exists(port)
+            Threading.Thread.Sleep(50)
+        Loop
+        gpsstart(port)
+        Return p
+    End Function
+
+    Sub StopReceiver(ByVal p As Process)
+        gps1.Close()
+        p.Kill()
     End Sub
 End Module
