@@ -39,7 +39,7 @@ Module Helpers
         Dim port = file & ".pty"
         Dim script = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/gps-receiver")
         Dim p = Process.Start(New ProcessStartInfo(script, port & " " & file) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Do Until IO.File.Exists(port)
+        Do Until IO.File.Exists(port) OrElse p.HasExited
             Threading.Thread.Sleep(50)
         Loop
         gpsstart(port)
