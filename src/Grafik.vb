@@ -76,6 +76,8 @@ Module Grafik
         ' Releasing the device contexts completes the copy into the bitmap.
         destGraphics.ReleaseHdc(destHDC)
         g.ReleaseHdc(hdc)
+        destGraphics.Dispose()
+        g.Dispose()
         picturebox.Image = bitmap
     End Sub
 

@@ -44,7 +44,7 @@ Module gpscom
         gps1.DataBits = 8
         gps1.Parity = Parity.None
         gps1.Handshake = Handshake.None
-        gps1.StopBits = StopBits.OnePointFive
+        gps1.StopBits = StopBits.One
         gps1.Open()
         ' getdata depends on kk, so gpsstart has to run before the first getdata call.
         kk = Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator
@@ -65,13 +65,12 @@ Module gpscom
                 ' An empty latitude means the receiver has no fix, so the RMC fields are left as
                 ' raw text.
                 If daty(0) <> "" Then
-                    ' Turns ddmm.mmmm into decimal degrees, which only works with four decimal
-                    ' places of minutes: "4807.0380" gives 48 + 070380/600000 = 48.1173.
-                    data(3) = FormatNumber(Mid(daty(0), 1, 2) + ((Mid(daty(0), 3, 2) & daty(1)) / 600000), 8)
+                    ' Turns ddmm.mmmm into decimal degrees, with any number of decimal places of
+                    ' minutes: "4807.038" gives 48 + 7.038/60 = 48.1173; south is negative.
+                    data(3) = FormatNumber(IIf(data(4) = "S", -1, 1) * (Mid(daty(0), 1, 2) + ((Mid(daty(0), 3, 2) + daty(1) / 10 ^ Len(daty(1))) / 60)), 8)
                     datz = data(5).Split(".")
-                    ' Longitude has three degree digits (dddmm.mmmm); the same four-place minutes
-                    ' rule applies.
-                    data(5) = FormatNumber(Mid(datz(0), 1, 3) + ((Mid(datz(0), 4, 2) & datz(1)) / 600000), 8)
+                    ' Longitude has three degree digits (dddmm.mmmm); west is negative.
+                    data(5) = FormatNumber(IIf(data(6) = "W", -1, 1) * (Mid(datz(0), 1, 3) + ((Mid(datz(0), 4, 2) + datz(1) / 10 ^ Len(datz(1))) / 60)), 8)
                     ' Swaps the NMEA dot for the local decimal separator so CDbl parses speed
                     ' under any culture.
                     data(7) = CDbl(Replace(data(7), ".", kk))

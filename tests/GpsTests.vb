@@ -21,6 +21,18 @@ Public Class GpsTests
     End Sub
 
     <Fact>
+    Public Sub SouthAndWestAreNegativeWhateverTheMinuteDecimals()
+        Dim p = StartReceiver("$GPRMC,123519,A,2254.40800,S,04310.419,W,022.4,084.4,230394,003.1,W*6A" & vbLf)
+        Try
+            getdata()
+            Assert.Equal(-22.9068, CDbl(data(3)), 8)
+            Assert.Equal(-43.17365, CDbl(data(5)), 8)
+        Finally
+            StopReceiver(p)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RmcWithoutFixStaysRaw()
         Dim p = StartReceiver("$GPRMC,081836,V,,,,,,,130998,,*1F" & vbLf & "$GPRMC,081836,V,,,,,,,130998,,*1F" & vbLf)
         Try
