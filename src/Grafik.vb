@@ -71,8 +71,7 @@ Module Grafik
         Dim destGraphics As Graphics = Graphics.FromImage(bitmap)
         Dim destHDC As Object = destGraphics.GetHdc
 
-        ' &HCC0020 is SRCCOPY, a plain copy of the source pixels.
-        cerun501.BitBlt(destHDC, 0, 0, bounds.Width, bounds.Height, hdc, 0, -48, &HCC0020)
+        cerun501.BitBlt(destHDC, 0, 0, bounds.Width, bounds.Height, hdc, 0, -48, SRCCOPY)
         ' Releasing the device contexts completes the copy into the bitmap.
         destGraphics.ReleaseHdc(destHDC)
         g.ReleaseHdc(hdc)

@@ -347,8 +347,8 @@ Module cerun501
         Dim a = FindWindow(lclass, x1)
         Form.Text = x1
         Dim l As Object = a
-        ' -1 makes the window topmost. Flags 3 keeps the current size and position.
-        SetWindowPos(l, -1, 0, 0, 0, 0, Flags)
+        ' Flags keeps the current size and position.
+        SetWindowPos(l, HWND_TOPMOST, 0, 0, 0, 0, Flags)
     End Sub
     Public Sub hinten(ByVal Form As Form)
         On Error Resume Next
@@ -357,8 +357,7 @@ Module cerun501
         Dim a = FindWindow(lclass, x1)
         Form.Text = x1
         Dim l As Object = a
-        ' -2 removes the topmost state.
-        SetWindowPos(l, -2, 0, 0, 0, 0, Flags)
+        SetWindowPos(l, HWND_NOTOPMOST, 0, 0, 0, 0, Flags)
     End Sub
     Public Sub most(ByVal Form As Form)
         On Error Resume Next
@@ -367,16 +366,16 @@ Module cerun501
         Dim a = FindWindow(lclass, x1)
         Form.Text = x1
         Dim l As Object = a
-        ' 0 places the window at the top of the normal Z-order.
-        SetWindowPos(l, 0, 0, 0, 0, 0, Flags)
+        ' HWND_MOST places the window at the top of the normal Z-order.
+        SetWindowPos(l, HWND_MOST, 0, 0, 0, 0, Flags)
     End Sub
 
     Public Const SWP_NOSIZE = 1 'Ignorieren der cx- und cy-Parameter; der Fenstergrößenbedingt durch die hWndInsertAfter und Flag Parameter geändert.
     Public Const SWP_NOMOVE = 2 'Hält die aktuelle Position konstant (ignoriert die X - und Y-Parameter). 
     ''' <summary>
-    ''' 3 is SWP_NOMOVE Or SWP_NOSIZE, so only the Z-order changes.
+    ''' Only the Z-order changes.
     ''' </summary>
-    Public Const Flags = 3 'SWP_NOMOVE Or SWP_NOSIZE
+    Public Const Flags = SWP_NOMOVE Or SWP_NOSIZE
     Public Const HWND_TOPMOST = -1 'Setzen Die windows am oberen realz auf. 
     Public Const HWND_MOST = 0
     Public Const HWND_NOTOPMOST = -2 'Setzen Die windows am unteren rand auf 

@@ -11,7 +11,7 @@ Imports System.Text
 Module gpscom
 
     Public gps1 As SerialPort = New SerialPort
-    Public l As String = Chr(13) & Chr(10)
+    Public l As String = vbCrLf
     Public gx As String
     Public km, km2 As Double
     Public data(24) As String
