@@ -24,7 +24,7 @@ Module Grafik
         Dim width As Double = Math.Ceiling(ImageSource.Width * Math.Abs(cosRad) + ImageSource.Height * Math.Abs(sinRad))
         Dim height As Double = Math.Ceiling(ImageSource.Width * Math.Abs(sinRad) + ImageSource.Height * Math.Abs(cosRad))
 
-        Dim ImageTarget As Bitmap = New Bitmap(CInt(Math.Ceiling(width)), CInt(Math.Ceiling(height)))
+        Dim ImageTarget As Bitmap = New Bitmap(CInt(width), CInt(height))
 
         Dim targetCentreX As Integer = ImageTarget.Width / 2
         Dim targetCentreY As Integer = ImageTarget.Height / 2

@@ -65,7 +65,7 @@ Module cerun501
         If MB = MB_ICONQUESTION Then x1 = MB_ICONQUESTION
         If MB = MB_ICONEXCLAMATION Then x1 = MB_ICONEXCLAMATION
         If MB = MB_ICONASTERISK Then x1 = MB_ICONASTERISK
-        Dim l1 = MessageBeep(x1)
+        MessageBeep(x1)
     End Sub
 #End Region
 
@@ -82,7 +82,6 @@ Module cerun501
     Public Function datei12(ByVal dateipfad)
         On Error Resume Next
         Dim dateinamex
-        Dim tmpstr
         For i As Object = 1 To Len(dateipfad) - 1
             If Mid(dateipfad, i, 1) = "\" Then dateinamex = LCase(Mid(dateipfad, i + 1, Len(dateipfad)))
         Next
@@ -292,20 +291,17 @@ Module cerun501
         Dim Path As String = apath()
         Dim objWriter As System.IO.StreamWriter
         Dim benutzer As String
-        Dim doji As String
         Dim version As String
 
-        doji = ""
         benutzer = app
         version = ver & " Time: " & FormatDateTime(System.IO.File.GetCreationTime(Path & exe), DateFormat.ShortDate)
 
         If shareware.Share = True Then benutzer = app & " [Demo]"
         If shareware.Share = False Then benutzer = app & " [Full]"
-        Dim x11 = Path & "About.ini"
-        objWriter = System.IO.File.CreateText(x11)
+        objWriter = System.IO.File.CreateText(Path & "About.ini")
         objWriter.WriteLine(benutzer)
         objWriter.WriteLine(version)
-        objWriter.WriteLine(doji)
+        objWriter.WriteLine()
         ' The file is flushed and closed before about.exe is started, so it is complete when that
         ' program opens it.
         objWriter.Flush()
@@ -346,9 +342,8 @@ Module cerun501
         Dim x1 = Form.Text
         Dim a = FindWindow(lclass, x1)
         Form.Text = x1
-        Dim l As Object = a
         ' Flags keeps the current size and position.
-        SetWindowPos(l, HWND_TOPMOST, 0, 0, 0, 0, Flags)
+        SetWindowPos(a, HWND_TOPMOST, 0, 0, 0, 0, Flags)
     End Sub
     Public Sub hinten(ByVal Form As Form)
         On Error Resume Next
@@ -356,8 +351,7 @@ Module cerun501
         Dim x1 = Form.Text
         Dim a = FindWindow(lclass, x1)
         Form.Text = x1
-        Dim l As Object = a
-        SetWindowPos(l, HWND_NOTOPMOST, 0, 0, 0, 0, Flags)
+        SetWindowPos(a, HWND_NOTOPMOST, 0, 0, 0, 0, Flags)
     End Sub
     Public Sub most(ByVal Form As Form)
         On Error Resume Next
@@ -365,9 +359,8 @@ Module cerun501
         Dim x1 = Form.Text
         Dim a = FindWindow(lclass, x1)
         Form.Text = x1
-        Dim l As Object = a
         ' HWND_MOST places the window at the top of the normal Z-order.
-        SetWindowPos(l, HWND_MOST, 0, 0, 0, 0, Flags)
+        SetWindowPos(a, HWND_MOST, 0, 0, 0, 0, Flags)
     End Sub
 
     Public Const SWP_NOSIZE = 1 'Ignorieren der cx- und cy-Parameter; der Fenstergrößenbedingt durch die hWndInsertAfter und Flag Parameter geändert.
@@ -386,13 +379,9 @@ Module cerun501
     Function VersionOS() As Int32
         Dim major
         Dim minor As Object
-        Dim revision As Object
-        Dim build As Object
 
         major = System.Environment.OSVersion.Version.Major
         minor = System.Environment.OSVersion.Version.Minor
-        revision = System.Environment.OSVersion.Version.Revision
-        build = System.Environment.OSVersion.Version.Build
 
         ' The checks run in ascending order and each match overwrites the previous one, e.g. 4.20
         ' gives 2004 and 5.2 gives 2006. A version that matches no check returns 0.

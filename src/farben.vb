@@ -35,7 +35,6 @@ Module Farben
     ''' </summary>
     Public Sub lesencolor()
         On Error Resume Next
-        Pfad = apath()
         Dim fileReader As System.IO.StreamReader
         Pfad = apath()
         fileReader = System.IO.File.OpenText(Pfad & "color.ini")
