@@ -2,10 +2,7 @@ Imports Microsoft.VisualBasic
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
-Imports System.Security.Cryptography
 Imports System.Windows.Forms
-Imports System.Windows.Forms.Form
-Imports System.Windows.Forms.Timer
 
 Module Grafik
     ''' <summary>

@@ -1,4 +1,3 @@
-Imports Headup.cerun501
 Imports system.runtime.interopservices
 Imports GPS.GPS
 Imports System.Threading
