@@ -167,18 +167,18 @@ Module gpscom
 
     Public Sub googlemaps(ByVal webbrowser As System.Windows.Forms.WebBrowser)
         On Error Resume Next
-        Dim hivep As Object
+        Dim installDir As Object
         Dim regKey As RegistryKey
-        'Goople maps
+        'Google Maps
         regKey = Registry.LocalMachine.OpenSubKey("Software\Apps\Google Maps", False)
-        hivep = regKey.GetValue("InstallDir")
+        installDir = regKey.GetValue("InstallDir")
         regKey.Close()
-        hivep = "\Program Files\GoogleMaps"
-        If System.IO.Directory.Exists(hivep) = False Then
-            hivep = "\programme\googleMaps"
+        installDir = "\Program Files\GoogleMaps"
+        If System.IO.Directory.Exists(installDir) = False Then
+            installDir = "\programme\googleMaps"
         End If
         Dim pfad1x
-        pfad1x = hivep & "\googlemaps.exe"
+        pfad1x = installDir & "\googlemaps.exe"
         If System.IO.File.Exists(pfad1x) Then
             Shellx(pfad1x, "")
         Else
